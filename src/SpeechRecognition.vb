@@ -8,6 +8,7 @@ Public Class SpeechRecognition
     Public Event SpeechRecognized As EventHandler(Of SpeechRecognizedEventArgs)
     Public Event SpeechRecognitionRejected As EventHandler(Of SpeechRecognitionRejectedEventArgs)
     Public Sub recevent(ByVal sender As Object, ByVal e As RecognitionEventArgs)
+        RaiseEvent SpeechRecognized(Me, e)
         ' Grammar phrases are at most two words, so slots 0 and 1 are the only ones filled; eleven
         ' slots leave room for longer phrases if the grammar grows.
         Dim Actualcommand(10) As String
@@ -140,10 +141,12 @@ Public Class SpeechRecognition
     End Sub
 
     Public Sub recfailevent(ByVal sender As Object, ByVal e As RecognitionEventArgs)
+        RaiseEvent SpeechRecognitionRejected(Me, e)
         RichTextBox1.Text = "What was that?"
     End Sub
     Public Sub auevent(ByVal sender As Object, ByVal e As AudioLevelUpdatedEventArgs)
         ' AudioLevel runs from 0 to 100, which fits the progress bar's default range.
+        RaiseEvent AudioLevelUpdated(Me, e)
         ProgressBar1.Value = e.AudioLevel
 
     End Sub
