@@ -146,14 +146,15 @@ Public Class SpeechRecognitionEngine
     End Sub
 
     Private Shared Sub Listen(input As Object)
-        Dim utterance = CType(input, IO.TextReader).ReadLine()
+        Dim reader = CType(input, IO.TextReader)
+        Dim utterance = reader.ReadLine()
         Do Until utterance Is Nothing
             SyncLock Listening
                 For Each engine In Listening
                     engine.Context.Post(AddressOf engine.Hear, utterance)
                 Next
             End SyncLock
-            utterance = CType(input, IO.TextReader).ReadLine()
+            utterance = reader.ReadLine()
         Loop
     End Sub
 
