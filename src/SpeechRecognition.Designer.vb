@@ -2,13 +2,14 @@
 Partial Class SpeechRecognition
     Inherits System.Windows.Forms.Form
 
-    'Form overrides dispose to clean up the component list.
+    'Form overrides dispose to clean up the component list and the recognizer.
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         Try
             If disposing AndAlso components IsNot Nothing Then
                 components.Dispose()
             End If
+            If disposing AndAlso recog IsNot Nothing Then recog.Dispose()
         Finally
             MyBase.Dispose(disposing)
         End Try

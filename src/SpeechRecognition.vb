@@ -164,6 +164,7 @@ Public Class SpeechRecognition
     ''' </summary>
     Private Sub Label1_Click(sender As System.Object, e As System.EventArgs) Handles Label1.Click
 
+        If recog IsNot Nothing Then recog.Dispose()
         recog = New SpeechRecognitionEngine
         recog.SetInputToDefaultAudioDevice()
         ' Default audio device is Microphone ; You may optionally use specific audio files

@@ -93,6 +93,10 @@ Public Class SpeechRecognitionTests
     Public Sub StartSaysYouCanSpeakNow()
         Start()
         Assert.Equal("You can speak now", Status)
+        Start()
+        Say("hello")
+        Say("hello")
+        Assert.Equal(2, Heard)
     End Sub
 
     <Fact>
@@ -186,7 +190,13 @@ Public Class SpeechRecognitionTests
         Raise(Form, "MouseMove", New MouseEventArgs(MouseButtons.Left, 0, 14, 5, 0))
         Raise(Form, "MouseUp", New MouseEventArgs(MouseButtons.Left, 1, 14, 5, 0))
         Assert.Equal(New Drawing.Point(start.X + 4, start.Y), Form.Location)
+        Me.Start()
         Click("Label6")
         Assert.True(Form.IsDisposed)
+        Lines.Add("hello")
+        Lines.Add("hello")
+        WaitFor(Function() Lines.Count = 0)
+        Application.DoEvents()
+        Assert.Equal(0, Heard)
     End Sub
 End Class

@@ -103,6 +103,7 @@ Public Class AudioLevelUpdatedEventArgs
 End Class
 
 Public Class SpeechRecognitionEngine
+    Implements IDisposable
     ''' <summary>Below this confidence an utterance fits no phrase and is rejected.</summary>
     Private Const Rejection As Single = 0.5
     ' One thread reads the input for every engine, so an engine started later hears the lines
@@ -143,6 +144,10 @@ Public Class SpeechRecognitionEngine
         SyncLock Listening
             Listening.Remove(Me)
         End SyncLock
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        RecognizeAsyncStop()
     End Sub
 
     Private Shared Sub Listen(input As Object)
