@@ -24,7 +24,7 @@ Public Class SpeechRecognition
         If x = 2 Then
             ' Each command has its own confidence threshold, and the text must equal the grammar
             ' phrase exactly, including case.
-            If (e.[Result].Confidence > 0.5) And (e.Result.Text = "open notepad") Then
+            If (e.Result.Confidence > 0.5) And (e.Result.Text = "open notepad") Then
                 Try
                     ' Slot 1 is the target word, so "open notepad" shows "Opening notepad" and
                     ' starts "notepad.exe".
@@ -35,7 +35,7 @@ Public Class SpeechRecognition
                     RichTextBox1.Text = ex.Message
                 End Try
 
-            ElseIf (e.[Result].Confidence > 0.8) And (e.Result.Text = "close notepad") Then
+            ElseIf (e.Result.Confidence > 0.8) And (e.Result.Text = "close notepad") Then
 
                 Try
                     RichTextBox1.Text = "closing " & Actualcommand(1)
@@ -46,17 +46,17 @@ Public Class SpeechRecognition
                     RichTextBox1.Text = ex.Message
 
                 End Try
-            ElseIf (e.[Result].Confidence > 0.8) And (e.Result.Text = "open wordpad") Then
+            ElseIf (e.Result.Confidence > 0.8) And (e.Result.Text = "open wordpad") Then
                 Try
                     RichTextBox1.Text = "Opening " & Actualcommand(1)
                     Process.Start("wordpad.exe")
                 Catch ex As Exception
                     RichTextBox1.Text = ex.Message
                 End Try
-            ElseIf (e.[Result].Confidence > 0.8) And (e.Result.Text = "close wordpad") Then
+            ElseIf (e.Result.Confidence > 0.8) And (e.Result.Text = "close wordpad") Then
                 RichTextBox1.Text = "Close " & Actualcommand(1)
                 Shell("taskkill /im wordpad.exe")
-            ElseIf (e.[Result].Confidence > 0.9) And (e.Result.Text = "open paint") Then
+            ElseIf (e.Result.Confidence > 0.9) And (e.Result.Text = "open paint") Then
                 Try
                     RichTextBox1.Text = "Opening " & Actualcommand(1)
                     Process.Start("mspaint")
@@ -64,71 +64,71 @@ Public Class SpeechRecognition
                     RichTextBox1.Text = ex.Message
                 End Try
 
-            ElseIf (e.[Result].Confidence > 0.8) And (e.Result.Text = "close paint") Then
+            ElseIf (e.Result.Confidence > 0.8) And (e.Result.Text = "close paint") Then
                 Try
                     RichTextBox1.Text = "Closing " & Actualcommand(1)
                     Shell("taskkill /im mspaint.exe")
                 Catch ex As Exception
                     RichTextBox1.Text = ex.Message
                 End Try
-            ElseIf (e.[Result].Confidence > 0.1) And (e.Result.Text = "goto google") Then
+            ElseIf (e.Result.Confidence > 0.1) And (e.Result.Text = "goto google") Then
                 RichTextBox1.Text = "Opening " & Actualcommand(1)
                 ' Process.Start with a URL hands it to the default browser through the shell.
                 Process.Start("http://google.co.in")
-            ElseIf (e.[Result].Confidence > 0.2) And (e.Result.Text = "goto facebook") Then
+            ElseIf (e.Result.Confidence > 0.2) And (e.Result.Text = "goto facebook") Then
                 RichTextBox1.Text = "Opening " & Actualcommand(1)
                 Shell("explorer http://facebook.com")
-            ElseIf (e.[Result].Confidence > 0.7) And (e.Result.Text = "goto yahoo") Then
+            ElseIf (e.Result.Confidence > 0.7) And (e.Result.Text = "goto yahoo") Then
                 RichTextBox1.Text = "Opening " & Actualcommand(1)
                 Shell("explorer http://yahoo.com")
-            ElseIf (e.[Result].Confidence > 0.8) And (e.Result.Text = "goto apple") Then
+            ElseIf (e.Result.Confidence > 0.8) And (e.Result.Text = "goto apple") Then
                 RichTextBox1.Text = "Opening " & Actualcommand(1)
                 Process.Start("http://apple.com")
             End If
         ElseIf x = 1 Then
-            If (e.[Result].Confidence > 0.8) And (e.Result.Text = "MyComputer") Then
+            If (e.Result.Confidence > 0.8) And (e.Result.Text = "MyComputer") Then
                 Try
                     RichTextBox1.Text = "Opening " & Actualcommand(0)
                     ' Opens Explorer with drive C: selected.
                     Process.Start("explorer.exe", "/e,/select,c:")
                 Catch ex As Exception
                 End Try
-            ElseIf (e.[Result].Confidence > 0.1) And (e.Result.Text = "Calculator") Then
+            ElseIf (e.Result.Confidence > 0.1) And (e.Result.Text = "Calculator") Then
                 Try
                     RichTextBox1.Text = "Opening " & Actualcommand(0)
                     Shell("calc")
                 Catch ex As Exception
                     RichTextBox1.Text = ex.Message
                 End Try
-            ElseIf (e.[Result].Confidence > 0.1) And (e.Result.Text = "C-Drive") Then
+            ElseIf (e.Result.Confidence > 0.1) And (e.Result.Text = "C-Drive") Then
                 Try
                     RichTextBox1.Text = "Opening " & Actualcommand(0)
                     Process.Start("c:\")
                 Catch ex As Exception
                     RichTextBox1.Text = ex.Message
                 End Try
-            ElseIf (e.[Result].Confidence > 0.7) And (e.Result.Text = "D-Drive") Then
+            ElseIf (e.Result.Confidence > 0.7) And (e.Result.Text = "D-Drive") Then
                 Try
                     RichTextBox1.Text = "Opening " & Actualcommand(0)
                     Process.Start("d:\")
                 Catch ex As Exception
                     RichTextBox1.Text = ex.Message
                 End Try
-            ElseIf (e.[Result].Confidence > 0.5) And (e.Result.Text = "C-Panel") Then
+            ElseIf (e.Result.Confidence > 0.5) And (e.Result.Text = "C-Panel") Then
                 Try
                     RichTextBox1.Text = "Opening " & Actualcommand(0)
                     Process.Start("control.exe")
                 Catch ex As Exception
                     RichTextBox1.Text = ex.Message
                 End Try
-            ElseIf (e.[Result].Confidence > 0.01) And (e.Result.Text = "TaskManager") Then
+            ElseIf (e.Result.Confidence > 0.01) And (e.Result.Text = "TaskManager") Then
                 Try
                     RichTextBox1.Text = "Opening " & Actualcommand(0)
                     Process.Start("taskmgr")
                 Catch ex As Exception
                     RichTextBox1.Text = ex.Message
                 End Try
-            ElseIf (e.[Result].Confidence > 0.2) And (e.Result.Text = "CommandPrompt") Then
+            ElseIf (e.Result.Confidence > 0.2) And (e.Result.Text = "CommandPrompt") Then
                 Try
                     RichTextBox1.Text = "Opening " & Actualcommand(0)
                     System.Diagnostics.Process.Start("C:\Windows\system32\cmd.exe")
