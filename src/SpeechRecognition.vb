@@ -14,7 +14,7 @@ Public Class SpeechRecognition
         Dim Actualcommand(10) As String
         Dim x As Long = 0
         For Each word As RecognizedWordUnit In e.Result.Words
-            Actualcommand((x)) = word.Text
+            Actualcommand(x) = word.Text
             x = x + 1
         Next
 
